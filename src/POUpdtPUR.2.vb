@@ -1,7 +1,7 @@
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-	Private Sub cmdsav_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub cmdsav_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSav.Click
 		Dim preci As System.Data.DataTable
 		Dim dateprev As String
 

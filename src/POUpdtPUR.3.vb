@@ -1,19 +1,19 @@
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-    Private mlocacode_defa As Double
+    Private mlocacode_defa As String
     Private mlocadesc_defa As String
 
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
 
-    Private Sub cmdrev_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdrev_Click(sender As System.Object, e As System.EventArgs) Handles cmdRev.Click
         ' Resetting AddMode to zero leaves edit mode before the record is reloaded.
         CurRec = Nothing : AddMode = Nothing
         Call InitReco()
     End Sub
 
-    Private Sub cmdFind_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdFind_Click(sender As System.Object, e As System.EventArgs) Handles cmdFind.Click
         TabControl1.SelectedTab = TabPage1
         Dim mSelected As String = ""
         mSelected = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", Val(brancode.Text), "")
@@ -23,7 +23,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdPrev_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdPrev_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrev.Click
         TabControl1.SelectedTab = TabPage1
         Dim dtAny As DataTable
         Dim mFind As String = ""
@@ -53,7 +53,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdNext_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdNext_Click(sender As System.Object, e As System.EventArgs) Handles cmdNext.Click
         TabControl1.SelectedTab = TabPage1
         Dim dtAny As DataTable
         Dim mFind As String = ""
@@ -76,20 +76,20 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cartamnt_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cartamnt_TextChanged(sender As System.Object, e As System.EventArgs) Handles cartamnt.TextChanged
         ' Totals are recalculated only while AddMode is at least 1. With AddMode at zero, as after
         ' navigation, text changes do not trigger a recalculation.
         If AddMode >= 1 Then Call RefrTotal()
     End Sub
 
-    Private Sub h_corrcode_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub h_corrcode_Click(sender As System.Object, e As System.EventArgs) Handles h_corrcode.Click
         If AddMode >= 1 Then
             corrcode.Text = HelpShow("acctcode", Me.Name, corrcode.Text, "acctcode", Val(brancode.Text), "")
             corrcode.Focus()
         End If
     End Sub
 
-    Private Sub corrcode_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub corrcode_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles corrcode.KeyDown
         If AddMode >= 1 Then
             If e.KeyCode = Keys.F2 Then
                 corrcode.Text = HelpShow("acctcode", Me.Name, corrcode.Text, "acctcode", Val(brancode.Text), "")
@@ -98,7 +98,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub corrcode_LostFocus(sender As System.Object, e As System.EventArgs)
+    Private Sub corrcode_LostFocus(sender As System.Object, e As System.EventArgs) Handles corrcode.LostFocus
         If AddMode >= 1 Then
             ' The name is cleared first so a stale name does not remain when the code is blank or
             ' not found.
@@ -120,7 +120,7 @@ Partial Public Class POUpdtPUR
             End If
         End If
     End Sub
-    Private Sub OEUpdtSLS_Resize(sender As System.Object, e As System.EventArgs)
+    Private Sub OEUpdtSLS_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
         ' Resize errors, such as sizes going negative on a small panel, are ignored.
         On Error Resume Next
         TabControl1.Width = Panel2.Width - 5
@@ -135,7 +135,7 @@ Partial Public Class POUpdtPUR
     End Sub
 
 
-    Private Sub BAdd1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BAdd1_Click(sender As System.Object, e As System.EventArgs) Handles BAdd1.Click
         On Error Resume Next
         With DataGridView1
             ' The first cell gets the row count plus one as a serial number, for example 3 rows
@@ -148,7 +148,7 @@ Partial Public Class POUpdtPUR
         DataGridView1.Focus()
     End Sub
 
-    Private Sub BDel1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BDel1_Click(sender As System.Object, e As System.EventArgs) Handles BDel1.Click
         On Error Resume Next
         ' The placeholder new row is never removed. A missing current row raises an error that is
         ' ignored.

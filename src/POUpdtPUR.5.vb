@@ -6,7 +6,7 @@ Imports System.Math
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
 
         ' Any failure below, such as no current row or a missing column, skips just that line and
         ' carries on, so ShowStock still runs.
@@ -22,27 +22,27 @@ Partial Public Class POUpdtPUR
 
         On Error GoTo 0
     End Sub
-    Private Sub DataGridView1_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs)
+    Private Sub DataGridView1_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         ' Cancelling stops the grid's default error dialog for cell values it cannot parse or
         ' format.
         e.Cancel = True
 
     End Sub
 
-    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         If AddMode >= 1 Then
             Datagridupdate1(e.RowIndex, False, False)
         End If
     End Sub
 
-    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         If AddMode >= 1 Then
             ' Same update as a cell click, but with the third flag set once editing has ended.
             Datagridupdate1(e.RowIndex, False, True)
         End If
     End Sub
 
-    Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If AddMode >= 1 Then
             Select Case e.KeyCode
 
@@ -54,7 +54,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub DataGridView1_UserDeletedRow(ByVal sender As Object, ByVal e As DataGridViewRowEventArgs)
+    Private Sub DataGridView1_UserDeletedRow(ByVal sender As Object, ByVal e As DataGridViewRowEventArgs) Handles DataGridView1.UserDeletedRow
 
         RefrTotal()
 

@@ -91,11 +91,11 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
         Me.Close()
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
     Private Function GetStock(ByVal mitemcode As String, ByVal mlocacode As Decimal) As Double
@@ -139,11 +139,12 @@ Partial Public Class POUpdtPUR
         GridStock.DataSource = dtstk
         GridStock.Refresh()
         With GridStock
-            ' These names must match the column aliases in the query above.
+            ' These names must match the column aliases in the query above, as the server returns
+            ' them: PostgreSQL folds unquoted aliases to lower case.
             .Columns("brancode").Visible = False
             .Columns("locacode").Visible = False
-            .Columns("StoreName").Width = 150
-            .Columns("Stock").Width = 100
+            .Columns("storename").Width = 150
+            .Columns("stock").Width = 100
         End With
         ' This stays 0 unless a row matches both the current branch and locacode with a non-NULL
         ' stock.
@@ -189,7 +190,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSwBranch.Click
         Dim mItemID As String
         Dim dt As DataTable
 
@@ -220,7 +221,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
         Me.Close()
     End Sub
 
@@ -228,7 +229,7 @@ Partial Public Class POUpdtPUR
 
     End Sub
 
-    Private Sub invdiscp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub invdiscp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles invdiscp.TextChanged
         If AddMode < 1 Then
             Exit Sub
         Else
@@ -236,7 +237,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub invdisca_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub invdisca_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles invdisca.TextChanged
         If AddMode < 1 Then
             Exit Sub
         Else
@@ -244,7 +245,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdPrintSLS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrintSLS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
 
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting

@@ -6,7 +6,7 @@ Partial Public Class POUpdtPUR
     ''' Fills the header and lines from an existing document. PUR and IMP vouchers pick a purchase
     ''' order stored as "POR". Every other type picks a sales quote stored as "SQT".
     ''' </summary>
-    Private Sub pickQuote_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pickQuote_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickPONO.Click
         If AddMode >= 1 Then
             Dim sQuote, sPRNo As String
             sQuote = ""
@@ -109,10 +109,10 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
-    Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
         ' This runs only when AddMode is 0. Setting VariantType.Null (1) opens the form for
         ' editing, and "**NEW**" marks a voucher number not yet assigned.
@@ -124,7 +124,7 @@ Partial Public Class POUpdtPUR
         End If
         ActiForm()
     End Sub
-    Private Sub h_cartcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub h_cartcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_cartcode.Click
         If AddMode >= 1 Then
             ' The button and F2 open the same account lookup, starting from the code already
             ' typed.
@@ -133,7 +133,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cartcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cartcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cartcode.KeyDown
         If AddMode >= 1 Then
             If (e.KeyCode = Keys.F2) Then
                 cartcode.Text = HelpShow("acctcode", Me.Name, cartcode.Text, "acctcode", brancode.Text, "")
@@ -145,7 +145,7 @@ Partial Public Class POUpdtPUR
     ''' <summary>
     ''' The name is cleared first so an empty or unknown code never shows a previous account's name.
     ''' </summary>
-    Private Sub cartcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cartcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cartcode.LostFocus
         cartdesc.Text = ""
         If Len(Trim(cartcode.Text)) <> 0 Then
             Dim dt As DataTable

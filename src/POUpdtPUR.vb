@@ -320,7 +320,7 @@ Partial Public Class POUpdtPUR
 
     End Sub
 
-    Private Sub cmdNew_Click(sender As Object, e As EventArgs)
+    Private Sub cmdNew_Click(sender As Object, e As EventArgs) Handles cmdNew.Click
         TabControl1.SelectedTab = TabPage1
         ' A new document can only be started from view mode. A second click while adding does
         ' nothing.
@@ -333,7 +333,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdEdt_Click(sender As Object, e As EventArgs)
+    Private Sub cmdEdt_Click(sender As Object, e As EventArgs) Handles cmdEdt.Click
         TabControl1.SelectedTab = TabPage1
         If AddMode = VariantType.Empty Then
             ' CurRec is kept, so the same saved document stays on screen and pickPONO stays
@@ -343,7 +343,7 @@ Partial Public Class POUpdtPUR
         Call ActiForm()
     End Sub
 
-    Private Sub cmdDel_Click(sender As Object, e As EventArgs)
+    Private Sub cmdDel_Click(sender As Object, e As EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
         ' This local mCurrDate hides the form-level one, so the assignment below leaves the form's
         ' date unchanged.
@@ -397,5 +397,28 @@ Partial Public Class POUpdtPUR
                 End If
             End If
         End If
+    End Sub
+
+    Private Sub POUpdtPUR_Load(sender As Object, e As EventArgs) Handles Me.Load
+        vochtype.Text = sVochType
+        brancode.Text = sBrancode
+        Dim dt As DataTable = GetADBranches(brancode.Text)
+        cmdSwBranch.Text = sBrancode & " - " & IIf(dt.Rows.Count > 0, Trim(dt.Rows(0).Item("brandesc") & ""), "")
+        AlowAdd = sAlowAdd
+        AlowEdt = sAlowEdt
+        AlowDel = sAlowDel
+        AlowPrnt = sAlowPrnt
+        mCurrDate = Today
+        Call InitReco()
+    End Sub
+
+    Private Sub InitReco()
+        ' In view mode CurRec follows whether the document on screen is saved.
+        If AddMode = VariantType.Empty Then
+            mQuery = "select 1 from glmast" & sYearTag & " where vochtype=@p0 and vochno=@p1 and brancode=@p2"
+            CurRec = IIf(getdata(dsnCompType, dsnCompStr, mQuery, vochtype.Text, vochno.Text, CInt(Val(brancode.Text))).Rows.Count > 0, VariantType.Null, VariantType.Empty)
+        End If
+        Call RefrForm()
+        Call ActiForm()
     End Sub
 End Class

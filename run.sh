@@ -1,0 +1,43 @@
+#!/usr/bin/env bash
+# Installs what is missing, starts PostgreSQL on 127.0.0.1 with the program's database, builds,
+# then runs the tests or starts the program.
+#   bash run.sh test           build and pass the tests (under Xvfb)
+#   bash run.sh start [TYPE]   start the program; TYPE is PUR (default), IMP, or a return type such as PRT
+set -euo pipefail
+cd "$(dirname "$0")"
+
+need=""
+command -v mono >/dev/null || need="$need mono-complete"
+[ -e /usr/lib/libgdiplus.so ] || [ -e /usr/lib/libgdiplus.so.0 ] || ls /usr/lib/*/libgdiplus.so* >/dev/null 2>&1 || need="$need libgdiplus"
+command -v xvfb-run >/dev/null || need="$need xvfb xauth"
+command -v pg_ctlcluster >/dev/null || need="$need postgresql"
+if [ -n "$need" ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
+fi
+
+read -r pgver pgcluster _ < <(pg_lsclusters -h | head -n 1)
+pg_ctlcluster "$pgver" "$pgcluster" start 2>/dev/null || true
+until runuser -u postgres -- pg_isready -q -h 127.0.0.1; do sleep 1; done
+if [ -z "$(runuser -u postgres -- psql -tAc "select 1 from pg_database where datname='poupdtpur'")" ]; then
+  runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create role poupdtpur login password 'poupdtpur'" 2>/dev/null || true
+  runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create database poupdtpur owner poupdtpur"
+  PGPASSWORD=poupdtpur psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U poupdtpur -d poupdtpur -f db/schema.sql -f db/data.sql
+fi
+
+case "${1:-}" in
+  test)
+    dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q
+    xvfb-run -a mono "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
+      tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --noresult --labels=Before
+    ;;
+  start)
+    dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q
+    if [ -n "${DISPLAY:-}" ]; then
+      mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
+    else
+      xvfb-run -a mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
+    fi
+    ;;
+  *) echo "usage: bash run.sh test | start [TYPE]" >&2; exit 2 ;;
+esac

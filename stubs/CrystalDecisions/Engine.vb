@@ -1,0 +1,47 @@
+' Stand-in for Crystal Reports' report engine (CrystalDecisions.CrystalReports.Engine), which no
+' registry serves. It keeps a report's data and parameter values so that CrystalReportViewer can
+' show them plainly; it lays out and renders nothing.
+Namespace CrystalDecisions.CrystalReports.Engine
+
+    Public Class ReportDocument
+        Private ReadOnly mParameterNames As New List(Of String)
+        Private mParameterValues As Object() = {}
+
+        ''' <summary>The rows the report prints.</summary>
+        Public ReadOnly Property DataSource As DataTable
+
+        ''' <summary>The parameters in their declared order; a report class declares them.</summary>
+        Public ReadOnly Property ParameterNames As IList(Of String)
+            Get
+                Return mParameterNames.AsReadOnly()
+            End Get
+        End Property
+
+        Public ReadOnly Property ParameterValues As Object()
+            Get
+                Return CType(mParameterValues.Clone(), Object())
+            End Get
+        End Property
+
+        Protected Sub DeclareParameter(ByVal name As String)
+            mParameterNames.Add(name)
+            ReDim Preserve mParameterValues(mParameterNames.Count - 1)
+        End Sub
+
+        Public Sub SetDataSource(ByVal dataTable As DataTable)
+            _DataSource = dataTable
+        End Sub
+
+        Public Sub SetParameterValue(ByVal index As Integer, ByVal value As Object)
+            If index < 0 OrElse index >= mParameterNames.Count Then
+                Throw New ArgumentOutOfRangeException(NameOf(index), "The report has no parameter at position " & index & ".")
+            End If
+            mParameterValues(index) = value
+        End Sub
+    End Class
+
+    Public Class ReportClass
+        Inherits ReportDocument
+    End Class
+
+End Namespace

@@ -17,7 +17,7 @@ if [ -n "$need" ]; then
 fi
 
 read -r pgver pgcluster _ < <(pg_lsclusters -h | head -n 1)
-pg_ctlcluster "$pgver" "$pgcluster" start 2>/dev/null || true
+pg_ctlcluster "$pgver" "$pgcluster" start >/dev/null 2>&1 || true
 until runuser -u postgres -- pg_isready -q -h 127.0.0.1; do sleep 1; done
 if [ -z "$(runuser -u postgres -- psql -tAc "select 1 from pg_database where datname='poupdtpur'")" ]; then
   runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create role poupdtpur login password 'poupdtpur'" 2>/dev/null || true
@@ -29,7 +29,7 @@ case "${1:-}" in
   test)
     dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q
     xvfb-run -a mono "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
-      tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --noresult --labels=Before
+      tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --noresult --labels=Before --timeout=60000
     ;;
   start)
     dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q

@@ -15,22 +15,24 @@ End Class
 Public Class DataGridViewNumericTextBoxCell
     Inherits DataGridViewTextBoxCell
 
-    Public Overrides ReadOnly Property EditType As Type
-        Get
-            Return GetType(DataGridViewNumericTextBoxEditingControl)
-        End Get
-    End Property
-End Class
+    Private mEditor As Control
 
-Public Class DataGridViewNumericTextBoxEditingControl
-    Inherits DataGridViewTextBoxEditingControl
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        mEditor = DataGridView.EditingControl
+        AddHandler mEditor.KeyPress, AddressOf Editor_KeyPress
+    End Sub
 
-    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-        Dim column As DataGridViewNumericTextBoxColumn = TryCast(EditingControlDataGridView?.CurrentCell?.OwningColumn, DataGridViewNumericTextBoxColumn)
-        Dim allowDecimal As Boolean = column IsNot Nothing AndAlso column.AllowDecimal
+    Public Overrides Sub DetachEditingControl()
+        If mEditor IsNot Nothing Then RemoveHandler mEditor.KeyPress, AddressOf Editor_KeyPress
+        mEditor = Nothing
+        MyBase.DetachEditingControl()
+    End Sub
+
+    Private Sub Editor_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        Dim allowDecimal As Boolean = DirectCast(OwningColumn, DataGridViewNumericTextBoxColumn).AllowDecimal
         If Not (Char.IsControl(e.KeyChar) Or Char.IsDigit(e.KeyChar) Or e.KeyChar = "-"c Or (e.KeyChar = "."c And allowDecimal)) Then
             e.Handled = True
         End If
-        MyBase.OnKeyPress(e)
     End Sub
 End Class

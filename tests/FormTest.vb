@@ -31,10 +31,11 @@ Public MustInherit Class FormTest
 
     <TearDown>
     Public Sub CloseForms()
-        mTimer.Stop()
+        ' Leaving a field can still open a message while the forms close, so answers go on until then.
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
+        mTimer.Stop()
     End Sub
 
     Protected Sub Sql(ByVal text As String, ByVal ParamArray args() As Object)

@@ -8,8 +8,9 @@ cd "$(dirname "$0")"
 
 need=""
 command -v mono >/dev/null || need="$need mono-complete"
-[ -e /usr/lib/libgdiplus.so ] || [ -e /usr/lib/libgdiplus.so.0 ] || ls /usr/lib/*/libgdiplus.so* >/dev/null 2>&1 || need="$need libgdiplus"
-command -v xvfb-run >/dev/null || need="$need xvfb xauth"
+[ -e /usr/lib/libgdiplus.so.0 ] || need="$need libgdiplus"
+command -v xvfb-run >/dev/null || need="$need xvfb"
+command -v xauth >/dev/null || need="$need xauth"
 command -v pg_ctlcluster >/dev/null || need="$need postgresql"
 if [ -n "$need" ]; then
   apt-get update -qq
@@ -22,17 +23,17 @@ until runuser -u postgres -- pg_isready -q -h 127.0.0.1; do sleep 1; done
 if [ -z "$(runuser -u postgres -- psql -tAc "select 1 from pg_database where datname='poupdtpur'")" ]; then
   runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create role poupdtpur login password 'poupdtpur'" 2>/dev/null || true
   runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create database poupdtpur owner poupdtpur"
-  PGPASSWORD=poupdtpur psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U poupdtpur -d poupdtpur -f db/schema.sql -f db/data.sql
+  PGOPTIONS="--client-min-messages=warning" PGPASSWORD=poupdtpur psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U poupdtpur -d poupdtpur -f db/schema.sql -f db/data.sql
 fi
 
 case "${1:-}" in
   test)
-    dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q
+    dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
     xvfb-run -a mono "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
       tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --noresult --labels=Before --timeout=60000
     ;;
   start)
-    dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q
+    dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q -clp:ErrorsOnly
     if [ -n "${DISPLAY:-}" ]; then
       mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
     else

@@ -46,8 +46,8 @@ Public Class LookupTests
         Raise(Form.cartcode, "OnLostFocus", EventArgs.Empty)
         Assert.AreEqual("2101", Form.cartcode.Text)
         Assert.AreEqual("Fast Cargo", Form.cartdesc.Text)
-        Form.cartcode.Text = ""
-        Pick("2101")
+        ' The list starts at the code already typed, so OK alone keeps it.
+        Answer(Sub(f) DirectCast(f, HelpForm).cmdOK.PerformClick())
         Raise(Form.cartcode, "OnKeyDown", New KeyEventArgs(Keys.F2))
         Assert.AreEqual("2101", Form.cartcode.Text)
     End Sub

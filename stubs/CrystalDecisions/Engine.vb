@@ -19,7 +19,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Public ReadOnly Property ParameterValues As Object()
             Get
-                Return CType(mParameterValues.Clone(), Object())
+                Return mParameterValues
             End Get
         End Property
 
@@ -32,10 +32,8 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _DataSource = dataTable
         End Sub
 
+        ' A position the report does not declare throws IndexOutOfRangeException.
         Public Sub SetParameterValue(ByVal index As Integer, ByVal value As Object)
-            If index < 0 OrElse index >= mParameterNames.Count Then
-                Throw New ArgumentOutOfRangeException(NameOf(index), "The report has no parameter at position " & index & ".")
-            End If
             mParameterValues(index) = value
         End Sub
     End Class

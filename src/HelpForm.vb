@@ -29,6 +29,7 @@ Friend Class HelpForm
     End Sub
 
     Private Sub HelpForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        ActiveControl = txtFind
         ' The list starts at the first code at or after the one already typed.
         If mStartAt = "" Then Exit Sub
         For i As Integer = 0 To grdList.Rows.Count - 1

@@ -413,6 +413,8 @@ Partial Public Class POUpdtPUR
     End Sub
 
     Private Sub InitReco()
+        ' A refused save counts only for the document it was made on.
+        misErrors = VariantType.Empty
         ' In view mode CurRec follows whether the document on screen is saved.
         If AddMode = VariantType.Empty Then
             mQuery = "select 1 from glmast" & sYearTag & " where vochtype=@p0 and vochno=@p1 and brancode=@p2"

@@ -98,6 +98,12 @@ Public Class SaveTests
         Click(Form.cmdDel)
         Assert.AreEqual(0, Rows("select iscancel from glmast where vochtype='PUR'").Rows(0)(0))
         Assert.AreEqual("000001", Form.vochno.Text)
+        ' A refused save on another document leaves Delete working.
+        NewDocument("CUP01", 0)
+        AnswerMsg(DialogResult.OK)
+        Click(Form.cmdSav)
+        Click(Form.cmdRev)
+        Find("000001")
         AnswerMsg(DialogResult.Yes)
         AnswerMsg(DialogResult.OK)
         Click(Form.cmdDel)

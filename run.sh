@@ -26,18 +26,25 @@ if [ -z "$(runuser -u postgres -- psql -tAc "select 1 from pg_database where dat
   PGOPTIONS="--client-min-messages=warning" PGPASSWORD=poupdtpur psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U poupdtpur -d poupdtpur -f db/schema.sql -f db/data.sql
 fi
 
+# Mono's Windows Forms opens the display, closes it and opens it again: an Xvfb that resets when its
+# last client leaves can refuse the second connection ("Could not open display").
+xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24 -noreset")
+
 case "${1:-}" in
   test)
     dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
-    xvfb-run -a mono "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
-      tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --noresult --labels=Before --timeout=60000
+    # The tests run inside the console runner: under Mono its separate agent process at times drops
+    # the connection as it stops ("Tcp transport error"), or dies while it unloads the tests. A hung
+    # run is stopped rather than left to stall the build.
+    timeout -k 10 900 "${xvfb[@]}" mono "$HOME/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
+      tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --inprocess --noresult --labels=Before --timeout=60000
     ;;
   start)
     dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q -clp:ErrorsOnly
     if [ -n "${DISPLAY:-}" ]; then
       mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
     else
-      xvfb-run -a mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
+      "${xvfb[@]}" mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
     fi
     ;;
   *) echo "usage: bash run.sh test | start [TYPE]" >&2; exit 2 ;;

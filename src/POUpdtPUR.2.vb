@@ -76,15 +76,15 @@ Partial Public Class POUpdtPUR
         End If
         mQuery = "brancode=" & Val(brancode.Text) & " and  vochtype='" & Replace(Trim(vochtype.Text), "'", "''") & "' "
         mQuery = mQuery & "and vochno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
-		If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) = True Then
+		If check_tranexist(dsnCompType, dsnCompStr, "glmast" & sYearTag, mQuery) = True Then
 		Else
 			'Insert New Info
-			mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+			mQuery = "Insert Into glmast" & sYearTag & "(brancode,vochtype,vochno,"
 			mQuery = mQuery & "iscancel,cancuser,cancdttm,entruser,entrdttm) "
 			mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & Replace(vochtype.Text, "'", "''") & "',"
 			mQuery = mQuery & "'" & Replace(Trim(vochno.Text), "'", "''") & "',"
 
-			mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyyMMdd hh:mm") & "'"
+			mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyyMMdd HH:mm") & "'"
 			mQuery = mQuery & ")"
 			mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
 			If Len(Trim(mErrMessage)) <= 0 Then
@@ -114,7 +114,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
             mQuery = mQuery & "updtuser='" & sUserId & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd HH:mm") & "' "
 
             mQuery = mQuery & "where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and "
             mQuery = mQuery & "brancode=" & Val(brancode.Text) & " "

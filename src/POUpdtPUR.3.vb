@@ -100,9 +100,9 @@ Partial Public Class POUpdtPUR
 
     Private Sub corrcode_LostFocus(sender As System.Object, e As System.EventArgs) Handles corrcode.LostFocus
         If AddMode >= 1 Then
-            ' The name is cleared first so a stale name does not remain when the code is blank or
-            ' not found.
-            prtyname.Text = "" : Dim dtAny As DataTable
+            ' The name, address and phone are cleared first so stale ones do not remain when the
+            ' code is blank or not found.
+            prtyname.Text = "" : address.Text = "" : telno.Text = "" : Dim dtAny As DataTable
             If Len(Trim(corrcode.Text)) Then
                 mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Replace(corrcode.Text, "'", "''") & "' "
                 dtAny = getdata(dsnCompType, dsnCompStr, mQuery)

@@ -459,7 +459,7 @@ Partial Public Class POUpdtPUR
         ' locadesc, itemdesc, refitemcode and pkngunit then come back null and show as a single
         ' space.
         mQuery = "select a.*,b.locadesc,c.itemdesc,c.refitemcode,c.pkngunit "
-        mQuery += "from ((ictran a "
+        mQuery += "from ((ictran" & sYearTag & " a "
         mQuery += "left join icloca b on b.brancode=a.brancode and b.locacode=a.locacode) "
         mQuery += "left join icitems c on c.itemcode=a.itemcode) "
         ' Val reads only the leading number of the text, so "12A" queries branch 12 and empty text

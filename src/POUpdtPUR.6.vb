@@ -66,6 +66,7 @@ Partial Public Class POUpdtPUR
                         SelectPickDate = False
                         mSelectPickDate = New ADPickDate
                         mSelectPickDate.ShowDialog()
+                        mSelectPickDate.Dispose()
                         If SelectPickDate = True Then
                             DataGridView1.CurrentRow.Cells("REFDATE").Value = Format(sPickDate, "yyyyMMdd")
                         End If
@@ -675,12 +676,12 @@ Partial Public Class POUpdtPUR
                                 mFraction = mQty
                             Case "BOX"
                                 qty1 = 0.0
-                                ' For BOX, qtyc is the whole part of qty / packsize and the
-                                ' leftover carton fraction is passed on as it is. After the
-                                ' Integer conversion qtyp is 0 or 1, e.g. packsize 12 and qty 30
-                                ' give 2.5, so qtyc 2 and qtyp 0.
+                                ' For BOX, qtyc is the whole part of qty / packsize and qtyp
+                                ' the leftover pieces, e.g. packsize 12 and qty 30 give 2.5, so
+                                ' qtyc 2 and qtyp 0.5 × 12 = 6.
                                 intPart = Math.Round(calcDiv(mQty, mctnConv), 3)
                                 mFraction = intPart - Int(intPart)
+                                mFraction = Math.Round(mFraction * mctnConv, 3)
                                 intPart = Int(intPart)
                         End Select
 

@@ -299,7 +299,9 @@ Partial Public Class POUpdtPUR
         With frm
             .CrystalReportViewer1.ReportSource = rptdoc
             .ShowDialog()
+            .Dispose()
         End With
+        rptdoc.Dispose()
         Me.Cursor = Cursors.Default
 
     End Sub

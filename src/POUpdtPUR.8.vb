@@ -153,10 +153,10 @@ Partial Public Class POUpdtPUR
             dt = getdata(dsnCompType, dsnCompStr, mQuery)
             If dt.Rows.Count >= 1 Then
                 cartdesc.Text = IIf(IsDBNull(dt.Rows(0).Item("acctdesc")) = True, "", dt.Rows(0).Item("acctdesc"))
+            ElseIf AddMode >= 1 Then
+                MsgBox("Invalid Code, Please re-enter correct one!")
+                cartcode.Focus()
             End If
-        ElseIf Len(Trim(cartcode.Text)) <> 0 And AddMode >= 1 Then
-            MsgBox("Invalid Code, Please re-enter correct one!")
-            cartcode.Focus()
         Else
             Exit Sub
         End If

@@ -117,7 +117,7 @@ Partial Public Class POUpdtPUR
                     If TblMaster.Rows.Count >= 1 Then
                         ' Only a positive iscancel marks the document cancelled. Null, 0 and
                         ' negative values leave the label hidden, which ButtRefr relies on.
-                        isCancel.Visible = IIf(IsDBNull(TblMaster.Rows(0).Item("iscancel")), False, IIf(TblMaster.Rows(0).Item("iscancel") <= 0, False, True))
+                        isCancel.Visible = If(IsDBNull(TblMaster.Rows(0).Item("iscancel")), False, IIf(TblMaster.Rows(0).Item("iscancel") <= 0, False, True))
                         vochno.Text = IIf(IsDBNull(TblMaster.Rows(0).Item("vochno")), "", TblMaster.Rows(0).Item("vochno"))
                         vochdate.Value = Format(TblMaster.Rows(0).Item("vochdate"), sDTDefaultFMT).ToString
                         ' PUR and IMP documents show the purchase order number. Other types show
@@ -375,12 +375,12 @@ Partial Public Class POUpdtPUR
                     mQuery = "Update glmast" & sYearTag & " set "
                     mQuery = mQuery & "iscancel=1,"
                     mQuery = mQuery & "cancuser='" & Replace(sUserId, "'", "''") & "',"
-                    mQuery = mQuery & "cancdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
+                    mQuery = mQuery & "cancdttm='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
                     mQuery = mQuery & "Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
                     mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                 End If
-                ' This runs whether or not the updates succeeded.
-                Call RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
+                ' The ledger lines are removed only once every update has succeeded.
+                If Len(Trim(mErrMessage)) <= 0 Then Call RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors = misErrors + 1
                     Me.txtMessage.Text = mErrMessage

@@ -41,7 +41,7 @@ Public Class GridTests
     End Sub
 
     <TestCase("PEN01", "7", 0, 7)>
-    <TestCase("CUP01", "30", 2, 0)>
+    <TestCase("CUP01", "30", 2, 6)>
     <TestCase("TILE01", "10", 6, 8)>
     Public Sub QtySplitsIntoBoxAndPcsByUnit(ByVal item As String, ByVal qty As String, ByVal box As Integer, ByVal pcs As Integer)
         StartForm()

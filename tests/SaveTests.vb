@@ -33,6 +33,19 @@ Public Class SaveTests
     End Sub
 
     <Test>
+    Public Sub SaveUnderYearTagKeepsDocumentInYearTables()
+        StartForm()
+        For Each t As String In {"glmast", "ictran", "gltran", "glaccts", "icloca", "icitems"}
+            Sql("drop table if exists " & t & "_y; create table " & t & "_y (like " & t & " including all); insert into " & t & "_y select * from " & t)
+        Next
+        sYearTag = "_y"
+        SaveDocument("CUP01", 24)
+        Assert.AreEqual({"2001", "ABC Traders"}, Rows("select corrcode, prtyname from glmast_y where vochtype='PUR'").Rows(0).ItemArray)
+        Assert.AreEqual(1, Form.DataGridView1.Rows.Count)
+        Sql("drop table glmast_y, ictran_y, gltran_y, glaccts_y, icloca_y, icitems_y")
+    End Sub
+
+    <Test>
     Public Sub EditAndSaveAgainReplacesLinesAndPosting()
         StartForm()
         SaveDocument("TILE01", 10, "PEN01", 5)
@@ -111,7 +124,7 @@ Public Class SaveTests
         AssertMessage("Document Cancelled Seccessfully!")
         Dim head As DataRow = Rows("select * from glmast where vochtype='PUR'").Rows(0)
         Assert.AreEqual({1, "ADMIN"}, {head("iscancel"), head("cancuser")})
-        Assert.AreNotEqual("", head("cancdttm"))
+        Assert.LessOrEqual(Math.Abs(DateDiff(DateInterval.Minute, CDate(head("cancdttm")), Now)), 1)
         Assert.AreEqual(1, Rows("select iscancel from ictran where vochtype='PUR'").Rows(0)(0))
         Assert.AreEqual(0, Ledger("PUR").Rows.Count)
         Assert.AreEqual("", Form.vochno.Text)

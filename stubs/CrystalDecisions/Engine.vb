@@ -4,6 +4,8 @@
 Namespace CrystalDecisions.CrystalReports.Engine
 
     Public Class ReportDocument
+        Inherits System.ComponentModel.Component
+
         Private ReadOnly mParameterNames As New List(Of String)
         Private mParameterValues As Object() = {}
 

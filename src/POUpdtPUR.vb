@@ -379,16 +379,15 @@ Partial Public Class POUpdtPUR
                     mQuery = mQuery & "Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
                     mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                 End If
-                ' The ledger lines are removed only once every update has succeeded.
-                If Len(Trim(mErrMessage)) <= 0 Then Call RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors = misErrors + 1
                     Me.txtMessage.Text = mErrMessage
                     MsgBox("Cancellation Failed ...... " & Trim(mErrMessage))
                     Exit Sub
                 Else
-                    ' On success the number is cleared and the form returns to view mode with no
-                    ' current record.
+                    ' The ledger lines are removed only once every update has succeeded. On success
+                    ' the number is cleared and the form returns to view mode with no current record.
+                    Call RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
                     MsgBox("Document Cancelled Seccessfully!")
                     vochno.Text = ""
                     AddMode = VariantType.Empty

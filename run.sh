@@ -32,7 +32,8 @@ xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24 -noreset")
 
 case "${1:-}" in
   test)
-    dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly
+    # No build server outlives the run: a CI that waits for every process it started ends with it.
+    dotnet build tests/MODPOUPDTPUR.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly --disable-build-servers
     # The tests run inside the console runner: under Mono its separate agent process at times drops
     # the connection as it stops ("Tcp transport error"), or dies while it unloads the tests. A hung
     # run is stopped rather than left to stall the build.
@@ -40,7 +41,7 @@ case "${1:-}" in
       tests/bin/Release/net48/MODPOUPDTPUR.Tests.dll --inprocess --noresult --labels=Before --timeout=60000
     ;;
   start)
-    dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q -clp:ErrorsOnly
+    dotnet build src/MODPOUPDTPUR.vbproj -c Release -nologo -v q -clp:ErrorsOnly --disable-build-servers
     if [ -n "${DISPLAY:-}" ]; then
       mono src/bin/Release/net48/MODPOUPDTPUR.exe "${@:2}"
     else

@@ -19,7 +19,9 @@ fi
 
 read -r pgver pgcluster _ < <(pg_lsclusters -h | head -n 1)
 pg_ctlcluster "$pgver" "$pgcluster" start >/dev/null 2>&1 || true
-until runuser -u postgres -- pg_isready -q -h 127.0.0.1; do sleep 1; done
+# The wait is bounded: a server that does not come up fails the run instead of stalling it.
+for _ in $(seq 120); do runuser -u postgres -- pg_isready -q -h 127.0.0.1 && break; sleep 1; done
+runuser -u postgres -- pg_isready -q -h 127.0.0.1 || { echo "PostgreSQL did not start on 127.0.0.1" >&2; exit 1; }
 if [ -z "$(runuser -u postgres -- psql -tAc "select 1 from pg_database where datname='poupdtpur'")" ]; then
   runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create role poupdtpur login password 'poupdtpur'" 2>/dev/null || true
   runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 -c "create database poupdtpur owner poupdtpur"

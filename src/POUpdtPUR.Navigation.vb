@@ -120,7 +120,7 @@ Partial Public Class POUpdtPUR
             End If
         End If
     End Sub
-    Private Sub OEUpdtSLS_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
+    Private Sub POUpdtPUR_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
         ' Resize errors, such as sizes going negative on a small panel, are ignored.
         On Error Resume Next
         TabControl1.Width = Panel2.Width - 5

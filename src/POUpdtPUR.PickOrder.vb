@@ -6,7 +6,7 @@ Partial Public Class POUpdtPUR
     ''' Fills the header and lines from an existing document. PUR and IMP vouchers pick a purchase
     ''' order stored as "POR". Every other type picks a sales quote stored as "SQT".
     ''' </summary>
-    Private Sub pickQuote_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickPONO.Click
+    Private Sub pickPONO_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickPONO.Click
         If AddMode >= 1 Then
             Dim sQuote, sPRNo As String
             sQuote = ""

@@ -245,7 +245,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdPrintSLS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
+    Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
 
         TabControl1.SelectedTab = TabPage1
         Me.Cursor = Cursors.AppStarting

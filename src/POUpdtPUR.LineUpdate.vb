@@ -34,7 +34,6 @@ Partial Public Class POUpdtPUR
         Dim mQtyC As Integer
         Dim mQtyP As Integer
         Dim mFraction As Decimal
-        Dim mpackSize As Decimal
         Dim mModeStr As String
         Dim mpcsTot As Decimal
         Dim mctnConv As Decimal
@@ -43,9 +42,7 @@ Partial Public Class POUpdtPUR
         Dim pcs1 As Decimal
         Dim qtyp1 As Decimal
         Dim mWtpUnit As Decimal
-        Dim mSelectPickDate As ADPickDate
-        Dim str1 As String
-        Dim str3 As String
+        Dim frmPickDate As ADPickDate
 
         ' Nothing happens, not even RefrTotal, unless AddMode is at least 1, the grid is editable
         ' and it has rows.
@@ -64,9 +61,9 @@ Partial Public Class POUpdtPUR
                         ' earlier pick cannot write a date when this dialog is cancelled. The
                         ' chosen date is stored as yyyyMMdd text.
                         SelectPickDate = False
-                        mSelectPickDate = New ADPickDate
-                        mSelectPickDate.ShowDialog()
-                        mSelectPickDate.Dispose()
+                        frmPickDate = New ADPickDate
+                        frmPickDate.ShowDialog()
+                        frmPickDate.Dispose()
                         If SelectPickDate = True Then
                             DataGridView1.CurrentRow.Cells("REFDATE").Value = Format(sPickDate, "yyyyMMdd")
                         End If
@@ -637,18 +634,18 @@ Partial Public Class POUpdtPUR
                         mQty = 0.0
                         mQty = Val(DataGridView1.CurrentRow.Cells("QTY").Value)
                         mctnConv = 0.0
-                        mpackSize = 0.0
+                        mWtpUnit = 0.0
                         ' packsize and wtpunit are read from the form fields, not from the current
                         ' row. Those fields hold the values from the most recent item lookup on
                         ' this screen. An item whose master has a null packsize or wtpunit leaves
                         ' the previous item's figures in place.
                         mctnConv = Val(packsize.Text)
-                        mpackSize = Val(wtpunit.Text)
+                        mWtpUnit = Val(wtpunit.Text)
                         mFraction = 0.0
                         intPart = 0.0
                         qty1 = 0.0
                         qtyp1 = 0.0
-                        qtyp1 = calcDiv(mpackSize, mctnConv)
+                        qtyp1 = calcDiv(mWtpUnit, mctnConv)
 
                         ' SQM example with wtpunit 1.44 and packsize 8: qty 10 gives 10 / 1.44 =
                         ' 6.944, so qtyc is 6 and qtyp is 0.944 × 8 = 7.552, stored as 8. A unit
@@ -659,7 +656,7 @@ Partial Public Class POUpdtPUR
                                 qty1 = mQty
                                 ' The carton count is rounded to 3 places before it is split.
                                 ' 6.9996 cartons becomes 7.000, giving 7 cartons and no remainder.
-                                intPart = Math.Round(calcDiv(qty1, mpackSize), 3)
+                                intPart = Math.Round(calcDiv(qty1, mWtpUnit), 3)
                                 ' Int rounds down; negative quantities exit above, so here this
                                 ' simply drops the decimals.
                                 mFraction = intPart - Int(intPart)
@@ -707,7 +704,7 @@ Partial Public Class POUpdtPUR
                 ElseIf UCase(DataGridView1.Columns.Item(.CurrentCell.ColumnIndex).Name) = "QTYC" Then
                     ' Editing the carton part rebuilds QTY from both qtyc and qtyp. Neither part
                     ' is checked for negative values here, unlike QTY and RATE.
-                    str1 = Trim(DataGridView1.CurrentRow.Cells("pkngunit").Value)
+                    mModeStr = Trim(DataGridView1.CurrentRow.Cells("pkngunit").Value)
                     qty1 = 0.0
                     qty1 = Val(DataGridView1.CurrentRow.Cells("QTY").Value)
                     ctn1 = Val(DataGridView1.CurrentRow.Cells("QTYC").Value)
@@ -727,7 +724,7 @@ Partial Public Class POUpdtPUR
                     ' For a unit code not listed, qty1 keeps the value just read from the QTY
                     ' cell. QTY is then written back unchanged and only the amounts are
                     ' recalculated.
-                    Select Case UCase(str1)
+                    Select Case UCase(mModeStr)
                         Case "SQM"
                             ' Rebuilding the same example, 6 cartons and 8 pieces give 6 × 1.44 +
                             ' 8 × (1.44 / 8) = 8.64 + 1.44 = 10.08, not the 10 that was split. The
@@ -755,7 +752,7 @@ Partial Public Class POUpdtPUR
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
                 ElseIf UCase(DataGridView1.Columns.Item(.CurrentCell.ColumnIndex).Name) = "QTYP" Then
                     ' Same rebuild as for qtyc, so editing either part recomputes QTY from both.
-                    str3 = Trim(DataGridView1.CurrentRow.Cells("pkngunit").Value)
+                    mModeStr = Trim(DataGridView1.CurrentRow.Cells("pkngunit").Value)
                     qty1 = 0.0
                     qty1 = Val(DataGridView1.CurrentRow.Cells("QTY").Value)
                     ctn1 = Val(DataGridView1.CurrentRow.Cells("QTYC").Value)
@@ -772,7 +769,7 @@ Partial Public Class POUpdtPUR
                     qtyp1 = 0.0
                     qtyp1 = calcDiv(mWtpUnit, mctnConv)
 
-                    Select Case UCase(str3)
+                    Select Case UCase(mModeStr)
                         Case "SQM"
                             qty1 = (ctn1 * mWtpUnit) + (pcs1 * qtyp1)
                         Case "PCS"

@@ -8,18 +8,18 @@ Partial Public Class POUpdtPUR
     ''' </summary>
     Private Sub pickPONO_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickPONO.Click
         If AddMode >= 1 Then
-            Dim sQuote, sPRNo As String
+            Dim sQuote, sQuoteType As String
             sQuote = ""
-            sPRNo = ""
+            sQuoteType = ""
             If vochtype.Text = "PUR" Or vochtype.Text = "IMP" Then
                 sQuote = HelpShow("PORDNO", Me.Name, vochtype.Text, "refno", Val(brancode.Text), "")
             Else
                 sQuote = HelpShow("squoteno", Me.Name, vochtype.Text, "refno", Val(brancode.Text), "")
             End If
             If vochtype.Text = "PUR" Or vochtype.Text = "IMP" Then
-                sPRNo = "POR"
+                sQuoteType = "POR"
             Else
-                sPRNo = "SQT"
+                sQuoteType = "SQT"
             End If
             ' A blank result from the lookup leaves the form untouched.
             If Len(Trim(sQuote)) > 0 Then
@@ -28,7 +28,7 @@ Partial Public Class POUpdtPUR
                 ' Only rows of this branch that are not cancelled count. A non-numeric branch code
                 ' becomes 0 through Val.
                 mQuery = "Select * from glmast" & sYearTag & " where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " "
-                mQuery = mQuery & "and vochtype='" & sPRNo & "' and vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
+                mQuery = mQuery & "and vochtype='" & sQuoteType & "' and vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
                 dt = getdata(dsnCompType, dsnCompStr, mQuery)
                 ' With no header row, the supplier code is unlocked again so it can be typed in.
                 If dt.Rows.Count <= 0 Then
@@ -50,7 +50,7 @@ Partial Public Class POUpdtPUR
                 corrcode.ReadOnly = True
                 h_corrcode.Enabled = False
                 mQuery = "Select * from glmast" & sYearTag & " where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " "
-                mQuery = mQuery & "and vochtype='" & sPRNo & "' and vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
+                mQuery = mQuery & "and vochtype='" & sQuoteType & "' and vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
                 dt1 = getdata(dsnCompType, dsnCompStr, mQuery)
                 If dt1.Rows.Count >= 1 Then
                     ' Null text columns become "" and null amounts become 0.
@@ -89,7 +89,7 @@ Partial Public Class POUpdtPUR
                 mQuery = mQuery + "left join icitems" & sYearTag & " c on c.itemcode=b.itemcode) "
                 mQuery = mQuery + "left join icloca d on d.brancode=b.brancode and d.locacode=b.locacode) "
                 mQuery = mQuery + "where (b.iscancel is null or b.iscancel<=0) and b.brancode=" & Val(brancode.Text) & " "
-                mQuery = mQuery & "and b.vochtype='" & sPRNo & "' and b.vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
+                mQuery = mQuery & "and b.vochtype='" & sQuoteType & "' and b.vochno='" & MySqlHelper.EscapeString(porno.Text) & "' "
                 mQuery = mQuery + "order by b.tranno "
                 dt = getdata(dsnCompType, dsnCompStr, mQuery)
                 ' Lines are numbered from their position in tranno order. Rows without an item

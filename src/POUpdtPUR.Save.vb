@@ -2,15 +2,15 @@ Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
 	Private Sub cmdsav_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSav.Click
-		Dim preci As System.Data.DataTable
+		Dim TblCorrs As System.Data.DataTable
 		Dim dateprev As String
 
         mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Replace(corrcode.Text, "'", "''") & "' "
-        preci = getdata(dsnCompType, dsnCompStr, mQuery)
-        If preci.Rows.Count >= 1 Then
-            prtyname.Text = IIf(IsDBNull(preci.Rows(0).Item("acctdesc")) = True, "", preci.Rows(0).Item("acctdesc"))
-            address.Text = IIf(IsDBNull(preci.Rows(0).Item("address")) = True, "", preci.Rows(0).Item("address"))
-            telno.Text = IIf(IsDBNull(preci.Rows(0).Item("telno")) = True, "", preci.Rows(0).Item("telno"))
+        TblCorrs = getdata(dsnCompType, dsnCompStr, mQuery)
+        If TblCorrs.Rows.Count >= 1 Then
+            prtyname.Text = IIf(IsDBNull(TblCorrs.Rows(0).Item("acctdesc")) = True, "", TblCorrs.Rows(0).Item("acctdesc"))
+            address.Text = IIf(IsDBNull(TblCorrs.Rows(0).Item("address")) = True, "", TblCorrs.Rows(0).Item("address"))
+            telno.Text = IIf(IsDBNull(TblCorrs.Rows(0).Item("telno")) = True, "", TblCorrs.Rows(0).Item("telno"))
         End If
 
 

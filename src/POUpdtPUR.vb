@@ -11,13 +11,14 @@ Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' CurRec, AddMode and misErrors hold VariantType members only as small numbers. Empty (0) is
-    ''' view mode and Null (1) is add/edit mode, so the "AddMode &gt;= 1" tests depend on Null being
-    ''' 1. CurRec above 0 means a saved document is on screen.
+    ''' CurRec and AddMode hold VariantType members only as small numbers. Empty (0) is view mode
+    ''' and Null (1) is add/edit mode, so the "AddMode &gt;= 1" tests depend on Null being 1.
+    ''' CurRec above 0 means a saved document is on screen. misErrors counts the failures of the
+    ''' last save or cancel.
     ''' </summary>
     Dim CurRec As VariantType
     Dim AddMode As VariantType
-    Dim misErrors As VariantType
+    Dim misErrors As Integer
     Dim mQuery, mErrMessage As String
     Dim mCurrDate As Date
     Dim AlowAdd, AlowEdt, AlowDel, AlowPrnt As Boolean
@@ -355,7 +356,7 @@ Partial Public Class POUpdtPUR
             If misErrors > 0 Then Exit Sub
             ansMsg = MsgBox("Are You Sure, Cancel this document ?", MsgBoxStyle.YesNo, "Question")
             If ansMsg = MsgBoxResult.Yes Then
-                misErrors = VariantType.Empty
+                misErrors = 0
                 mErrMessage = ""
                 ' Cancelling only sets iscancel=1 and deletes no rows. Stock lines go first, then
                 ' ledger lines, then the header. Each step runs only if the previous one returned
@@ -413,7 +414,7 @@ Partial Public Class POUpdtPUR
 
     Private Sub InitReco()
         ' A refused save counts only for the document it was made on.
-        misErrors = VariantType.Empty
+        misErrors = 0
         ' In view mode CurRec follows whether the document on screen is saved.
         If AddMode = VariantType.Empty Then
             mQuery = "select 1 from glmast" & sYearTag & " where vochtype=@p0 and vochno=@p1 and brancode=@p2"

@@ -14,8 +14,6 @@ Partial Public Class POUpdtPUR
     Private Function ConvertToHtmlFile_with_Images() As String
 
 
-        Dim html As String = ""
-
         Dim htmlToPdf As New System.Text.StringBuilder()
 
         htmlToPdf.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -98,13 +96,6 @@ Partial Public Class POUpdtPUR
         ' nine cells to stay aligned with this header.
         htmlToPdf.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
         htmlToPdf.Append("style='border: solid 1px Silver; font-size: x-small;'>")
-
-        Dim cvar As String = ""
-        cvar = "TRANNO,ITEMCODE,ITEMDESC,ITEMBRAND"
-        cvar = UCase(cvar)
-        Dim ctxtbx As String = ""
-        ctxtbx = "TRANNO"
-        ctxtbx = UCase(ctxtbx)
 
         htmlToPdf.Append("<tr align='center' valign='top'>")
         htmlToPdf.Append("<td align='center' valign='top' style='border: solid 1px blue;'>")
@@ -315,8 +306,7 @@ Partial Public Class POUpdtPUR
 
         ' The builder is converted once, at the end, after every section has been appended in page
         ' order.
-        html = htmlToPdf.ToString()
-        Return html
+        Return htmlToPdf.ToString()
     End Function
 
 #End Region

@@ -29,13 +29,11 @@ Partial Public Class POUpdtPUR
         Dim mTRate3 As Double
 
         Dim mQty As Decimal
-        Dim mDecimal As Decimal
         Dim intPart As Decimal
         Dim mQtyC As Integer
         Dim mQtyP As Integer
         Dim mFraction As Decimal
         Dim mModeStr As String
-        Dim mpcsTot As Decimal
         Dim mctnConv As Decimal
         Dim qty1 As Decimal
         Dim ctn1 As Decimal
@@ -716,8 +714,6 @@ Partial Public Class POUpdtPUR
                     mWtpUnit = Val(wtpunit.Text)
 
                     mQty = 0.0
-                    mpcsTot = 0.0
-                    mDecimal = 0.0
                     qtyp1 = 0.0
                     qtyp1 = calcDiv(mWtpUnit, mctnConv)
 
@@ -764,8 +760,6 @@ Partial Public Class POUpdtPUR
                     mWtpUnit = Val(wtpunit.Text)
 
                     mQty = 0.0
-                    mpcsTot = 0.0
-                    mDecimal = 0.0
                     qtyp1 = 0.0
                     qtyp1 = calcDiv(mWtpUnit, mctnConv)
 

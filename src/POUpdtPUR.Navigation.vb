@@ -9,7 +9,7 @@ Partial Public Class POUpdtPUR
 
     Private Sub cmdrev_Click(sender As System.Object, e As System.EventArgs) Handles cmdRev.Click
         ' Resetting AddMode to zero leaves edit mode before the record is reloaded.
-        CurRec = Nothing : AddMode = Nothing
+        CurRec = VariantType.Empty : AddMode = VariantType.Empty
         Call InitReco()
     End Sub
 
@@ -18,7 +18,7 @@ Partial Public Class POUpdtPUR
         Dim mSelected As String = ""
         mSelected = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", Val(brancode.Text), "")
         If Len(Trim(mSelected)) Then
-            vochno.Text = mSelected : AddMode = Nothing
+            vochno.Text = mSelected : AddMode = VariantType.Empty
             Call InitReco()
         End If
     End Sub
@@ -48,7 +48,7 @@ Partial Public Class POUpdtPUR
 
         ' An empty result keeps the current voucher on screen instead of clearing it.
         If Len(Trim(mFind)) Then
-            vochno.Text = mFind : AddMode = Nothing
+            vochno.Text = mFind : AddMode = VariantType.Empty
             Call InitReco()
         End If
     End Sub
@@ -71,7 +71,7 @@ Partial Public Class POUpdtPUR
         End If
 
         If Len(Trim(mFind)) Then
-            vochno.Text = mFind : AddMode = Nothing
+            vochno.Text = mFind : AddMode = VariantType.Empty
             Call InitReco()
         End If
     End Sub
@@ -140,7 +140,7 @@ Partial Public Class POUpdtPUR
         With DataGridView1
             ' The first cell gets the row count plus one as a serial number, for example 3 rows
             ' gives 4.
-            .Rows.Add(New Object() {Val(DataGridView1.Rows.Count.ToString) + 1})
+            .Rows.Add(New Object() {DataGridView1.Rows.Count + 1})
             .Rows(Me.DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa
             .Rows(Me.DataGridView1.Rows.Count - 1).Cells("locadesc").Value = mlocadesc_defa
         End With

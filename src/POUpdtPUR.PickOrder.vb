@@ -116,9 +116,9 @@ Partial Public Class POUpdtPUR
         TabControl1.SelectedTab = TabPage1
         ' This runs only when AddMode is 0. Setting VariantType.Null (1) opens the form for
         ' editing, and "**NEW**" marks a voucher number not yet assigned.
-        If AddMode = Nothing Then
+        If AddMode = VariantType.Empty Then
             vochno.Text = "**NEW**"
-            CurRec = Nothing
+            CurRec = VariantType.Empty
             vochdate.Value = Now()
             AddMode = VariantType.Null
         End If

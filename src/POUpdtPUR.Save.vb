@@ -3,7 +3,6 @@ Partial Public Class POUpdtPUR
 
 	Private Sub cmdsav_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSav.Click
 		Dim TblCorrs As System.Data.DataTable
-		Dim dateprev As String
 
         mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Replace(corrcode.Text, "'", "''") & "' "
         TblCorrs = getdata(dsnCompType, dsnCompStr, mQuery)
@@ -56,10 +55,7 @@ Partial Public Class POUpdtPUR
 		misErrors = 0
 		mErrMessage = ""
 
-        dateprev = Format(vochdate.Value, "yyyyMMdd")
-        Dim boolans As Boolean
-        boolans = ChckPerd(vochdate.Value)
-        If boolans = False Then
+        If ChckPerd(vochdate.Value) = False Then
             MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
@@ -97,7 +93,7 @@ Partial Public Class POUpdtPUR
 
 		If Len(Trim(mErrMessage)) <= 0 Then
 			mQuery = "Update glmast" & sYearTag & " Set "
-			mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+			mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
 			mQuery = mQuery & "squoteno='',"
             mQuery = mQuery & "porno='" & Trim(Replace(porno.Text, "'", "")) & "',"
             mQuery = mQuery & "corrcode='" & Replace(corrcode.Text, "'", "''") & "',"
@@ -189,7 +185,7 @@ Partial Public Class POUpdtPUR
                 sqlstrinsert = sqlstrinsert & "'" & Replace(vochno.Text, "'", "''") & "',"
 
                 sqlstrinsert = sqlstrinsert & mtranno & ","
-                sqlstrinsert = sqlstrinsert & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                sqlstrinsert = sqlstrinsert & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                 If IsDBNull(DataGridView1.Rows(tix).Cells("locacode").Value) Then
                     sqlstrinsert = sqlstrinsert & "1,"
                 Else
@@ -355,7 +351,7 @@ Partial Public Class POUpdtPUR
 
 
             mCurrDate = vochdate.Value
-            AddMode = 0
+            AddMode = VariantType.Empty
             CurRec = VariantType.Null
             RefrForm()
             ActiForm()

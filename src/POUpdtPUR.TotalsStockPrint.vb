@@ -10,9 +10,9 @@ Partial Public Class POUpdtPUR
     Dim dtTable As DataTable
 
     Private Sub RefrTotal()
-        Dim i, r As Integer
-        Dim amt, camnt, namnt, discper, discamt As Double
-        Dim sp1, sp2, sp3, sp4 As Double
+        Dim i As Integer
+        Dim amt, camnt, discper As Double
+        Dim lineamt, linedisc As Double
 
         ' Any failing cell read or conversion is skipped silently, and totals may stay partly
         ' summed.
@@ -25,8 +25,7 @@ Partial Public Class POUpdtPUR
         nnetamnt.Text = 0
         ' After the loop mtranno equals the number of grid rows.
         mtranno = 0
-        r = 0
-        For i = r To DataGridView1.Rows.Count - 1
+        For i = 0 To DataGridView1.Rows.Count - 1
             mtranno = mtranno + 1
             tamount.Text = Val(tamount.Text) + Val(DataGridView1.Rows(i).Cells("amount").Value)
             tdiscamnt.Text = Val(tdiscamnt.Text) + Val(DataGridView1.Rows(i).Cells("discamnt").Value)
@@ -56,20 +55,17 @@ Partial Public Class POUpdtPUR
                 discper = calcDiv(Val(invdisca.Text), Val(tamount.Text) - Val(tdiscamnt.Text)) * 100
                 For i = 0 To DataGridView1.Rows.Count - 1
                     DataGridView1.Rows(i).Cells("invdiscp").Value = discper
-                    sp1 = Val(DataGridView1.Rows(i).Cells("amount").Value) - Val(DataGridView1.Rows(i).Cells("discamnt").Value)
-                    sp2 = 0
-                    sp2 = Math.Round(sp1 * calcDiv(discper, 100), 0)
-                    DataGridView1.Rows(i).Cells("invdisca").Value = sp2
+                    lineamt = Val(DataGridView1.Rows(i).Cells("amount").Value) - Val(DataGridView1.Rows(i).Cells("discamnt").Value)
+                    linedisc = 0
+                    linedisc = Math.Round(lineamt * calcDiv(discper, 100), 0)
+                    DataGridView1.Rows(i).Cells("invdisca").Value = linedisc
                 Next
             Else
                 ' This is reached only when invdiscp is nonzero but its rounded amount came out 0,
                 ' so every line's invoice discount is cleared.
-                discamt = 0
                 For i = 0 To DataGridView1.Rows.Count - 1
-                    DataGridView1.Rows(i).Cells("invdiscp").Value = discamt
-                    sp3 = Val(DataGridView1.Rows(i).Cells("amount").Value) - Val(DataGridView1.Rows(i).Cells("discamnt").Value)
-                    sp4 = 0
-                    DataGridView1.Rows(i).Cells("invdisca").Value = sp4
+                    DataGridView1.Rows(i).Cells("invdiscp").Value = 0
+                    DataGridView1.Rows(i).Cells("invdisca").Value = 0
                 Next
             End If
         End If

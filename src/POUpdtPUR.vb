@@ -107,7 +107,7 @@ Partial Public Class POUpdtPUR
             If CurRec <= 0 Then
                 If AddMode = VariantType.Null Then
                     vochno.Text = "**NEW**"
-                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT).ToString
+                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT)
                 End If
             Else
                 If Len(Trim(vochno.Text)) <> 0 Then
@@ -120,7 +120,7 @@ Partial Public Class POUpdtPUR
                         ' negative values leave the label hidden, which ButtRefr relies on.
                         isCancel.Visible = If(IsDBNull(TblMaster.Rows(0).Item("iscancel")), False, IIf(TblMaster.Rows(0).Item("iscancel") <= 0, False, True))
                         vochno.Text = IIf(IsDBNull(TblMaster.Rows(0).Item("vochno")), "", TblMaster.Rows(0).Item("vochno"))
-                        vochdate.Value = Format(TblMaster.Rows(0).Item("vochdate"), sDTDefaultFMT).ToString
+                        vochdate.Value = Format(TblMaster.Rows(0).Item("vochdate"), sDTDefaultFMT)
                         ' PUR and IMP documents show the purchase order number. Other types show
                         ' squoteno in the same box.
                         If vochtype.Text = "PUR" Or vochtype.Text = "IMP" Then

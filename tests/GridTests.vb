@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Issue 4: the numeric columns, line arithmetic, unit split, stock panel and totals.</summary>
+''' <summary>The numeric columns, line arithmetic, unit split, stock panel and totals.</summary>
 Public Class GridTests
     Inherits FormTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 3: Find, the account and carrier lookups, Switch Branch, grid lookups and Pick P/O.</summary>
+''' <summary>Find, the account and carrier lookups, Switch Branch, grid lookups and Pick P/O.</summary>
 Public Class LookupTests
     Inherits FormTest
 

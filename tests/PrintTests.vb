@@ -1,6 +1,6 @@
 Imports CrystalDecisions.CrystalReports.Engine
 
-''' <summary>Issue 6: the Print button hands the report its data and parameters.</summary>
+''' <summary>The Print button hands the report its data and parameters.</summary>
 Public Class PrintTests
     Inherits FormTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 5: save, numbering, period check, ledger posting and cancel.</summary>
+''' <summary>Save, numbering, period check, ledger posting and cancel.</summary>
 Public Class SaveTests
     Inherits FormTest
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: start, view, Previous/Next, New, Edit/Undo, Copy and Close.</summary>
+''' <summary>Start, view, Previous/Next, New, Edit/Undo, Copy and Close.</summary>
 Public Class StartTests
     Inherits FormTest
 

@@ -187,17 +187,17 @@ Partial Public Class POUpdtPUR
     End Sub
 
     Private Sub cmdSwBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSwBranch.Click
-        Dim mItemID As String
+        Dim mSelected As String
         Dim dt As DataTable
 
         Dim curBranch As Integer
         Dim curBranchName As String
         ' The branch can be switched only when no record is being added or edited.
         If AddMode <= 0 Then
-            mItemID = ""
-            mItemID = HelpShow("brancode", Me.Name, brancode.Text, "brancode", Val(brancode.Text), "")
-            If Len(Trim(mItemID)) > 0 Then
-                brancode.Text = mItemID
+            mSelected = ""
+            mSelected = HelpShow("brancode", Me.Name, brancode.Text, "brancode", Val(brancode.Text), "")
+            If Len(Trim(mSelected)) > 0 Then
+                brancode.Text = mSelected
                 curBranch = Val(brancode.Text)
                 curBranchName = ""
                 dt = GetADBranches(brancode.Text)

@@ -346,11 +346,8 @@ Partial Public Class POUpdtPUR
 
     Private Sub cmdDel_Click(sender As Object, e As EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
-        ' This local mCurrDate hides the form-level one, so the assignment below leaves the form's
-        ' date unchanged.
-        Dim mCurrDate As Date, ansMsg As Object
+        Dim ansMsg As Object
         If AddMode = VariantType.Empty Then
-            mCurrDate = vochdate.Value
             ' Any failure already counted in misErrors stops the cancel before the prompt is
             ' shown.
             If misErrors > 0 Then Exit Sub
